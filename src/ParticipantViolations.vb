@@ -179,6 +179,7 @@ Public Class ParticipantViolations
         Me.bsViolations.ResumeBinding()
         Me.bsSanctions.ResumeBinding()
         Me.bsBenefitRestriction.ResumeBinding()
+        PopulateModDateAndUser()
 
         ' This must come after the navigation lines above, or they would overwrite it. With no
         ' participant, navigation and delete stay off whatever the validity.
