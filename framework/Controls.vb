@@ -14,6 +14,35 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Property RemoveRowButton As Button
         Public Property RowValid As Boolean = True
         Public Property RowEditing As Integer = -1
+        Private _source As BindingSource
+
+        ''' <summary>The current row follows the position of the bound source, and a row added at the
+        ''' end becomes the current one.</summary>
+        Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
+            If _source IsNot Nothing Then
+                RemoveHandler _source.PositionChanged, AddressOf SourcePositionChanged
+                RemoveHandler _source.ListChanged, AddressOf SourceListChanged
+            End If
+            _source = TryCast(Me.DataSource, BindingSource)
+            If _source IsNot Nothing Then
+                AddHandler _source.PositionChanged, AddressOf SourcePositionChanged
+                AddHandler _source.ListChanged, AddressOf SourceListChanged
+            End If
+            MyBase.OnDataSourceChanged(e)
+        End Sub
+
+        Private Sub SourceListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            If e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _source.Count - 1 Then
+                _source.Position = e.NewIndex
+                SourcePositionChanged(sender, e)
+            End If
+        End Sub
+
+        Private Sub SourcePositionChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If _source.Position >= 0 AndAlso _source.Position < Me.RowCount AndAlso (Me.CurrentCell Is Nothing OrElse Me.CurrentCell.RowIndex <> _source.Position) Then
+                Me.CurrentCell = Me.Rows(_source.Position).Cells(If(Me.CurrentCell Is Nothing, 0, Me.CurrentCell.ColumnIndex))
+            End If
+        End Sub
 
         Public Sub SetGridStyle()
             Me.EnableHeadersVisualStyles = False
@@ -65,6 +94,28 @@ Namespace TALMEBEX.Infrastructure.Control
         Private Shared Function ItemValue(ByVal item As Object, ByVal member As String) As Object
             Return item.GetType().GetProperty(member).GetValue(item, Nothing)
         End Function
+
+        ''' <summary>A code cell edits with its column's list of codes, and one with no code yet opens
+        ''' on the first code of that list.</summary>
+        Protected Overrides Sub OnEditingControlShowing(ByVal e As DataGridViewEditingControlShowingEventArgs)
+            Dim combo = TryCast(e.Control, ComboBox)
+            Dim column = TryCast(Me.CurrentCell.OwningColumn, DataGridViewComboBoxColumn)
+            If combo IsNot Nothing AndAlso column IsNot Nothing AndAlso column.DataSource IsNot Nothing Then
+                If combo.Items.Count = 0 Then
+                    combo.DisplayMember = column.DisplayMember
+                    combo.ValueMember = column.ValueMember
+                    combo.DataSource = column.DataSource
+                End If
+                Dim code As Object = ListItem(column, column.ValueMember, Me.CurrentCell.Value)
+                If code Is Nothing AndAlso combo.Items.Count > 0 Then
+                    code = combo.Items(0)
+                    Dim item As Object = Me.CurrentRow.DataBoundItem
+                    item.GetType().GetProperty(column.DataPropertyName).SetValue(item, ItemValue(code, column.ValueMember), Nothing)
+                End If
+                combo.SelectedItem = code
+            End If
+            MyBase.OnEditingControlShowing(e)
+        End Sub
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
             RowEditing = e.RowIndex

@@ -362,10 +362,10 @@ Public Class ParticipantViolations
         If Me.grdSanctions.RowValid Then
 
             Me.bsSanctions.AddNew()
-            Me.grdSanctions.CurrentCell = Me.grdSanctions(colViolationType.Index, Me.grdSanctions.CurrentRow.Index)
+            Me.grdSanctions.CurrentCell = Me.grdSanctions(colSanctionType.Index, Me.grdSanctions.CurrentRow.Index)
 
         Else
-            Me.grdSanctions.CurrentCell = Me.grdSanctions(colViolationType.Index, Me.grdSanctions.CurrentRow.Index)
+            Me.grdSanctions.CurrentCell = Me.grdSanctions(colSanctionType.Index, Me.grdSanctions.CurrentRow.Index)
 
         End If
 

@@ -3,6 +3,8 @@ Imports System.Reflection
 Imports TALMEBEX.Shell
 Imports TALMEBEX.ClinicServices.ParticipantViolations
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>The program as a user starts it, on a copy of the shipped data file.</summary>
 Public Class Screen
     Implements IDisposable
