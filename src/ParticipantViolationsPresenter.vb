@@ -741,6 +741,7 @@ Public Class ParticipantViolationsPresenter
     Protected Overrides Sub PrepareToSave()
         'CReate the Violation List Again
         View.PrepareToSave()
+        View.AddParticipantBenefitRestriction()
         ' The view pushes its current entries first, so the base save preparation works on the
         ' lists as the user left them.
         MyBase.PrepareToSave()
