@@ -926,11 +926,11 @@ Public Class ParticipantViolations
         ' The agency number goes out only when the return box is checked, and 0 otherwise. The
         ' flag value switches with it.
         If Not _blnReturnAgencyClicked Then
-            parameters.Add("@blnReturnChecked", "Y")
+            parameters.Add("@blnReturnChecked", "N")
             parameters.Add("@FFLocalAgencyID", 0)
         Else
             parameters.Add("@FFLocalAgencyID", Me._presenter.GetLocalAgencyNumber())
-            parameters.Add("@blnReturnChecked", "N")
+            parameters.Add("@blnReturnChecked", "Y")
         End If
 
         parameters.Add("@BFam_ID", Me._presenter.BenefitFamilyID)
