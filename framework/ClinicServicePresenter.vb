@@ -81,9 +81,7 @@ Namespace TALMEBEX.CSViewModule
 
         Protected Function SaveBenefitFamily() As Boolean
             PrepareToSave()
-            Dim saved As Boolean = DataModule.SaveBenefitFamily()
-            If saved Then UpdateFamilyAlerts(Enumerations.FamilyAlertUpdateData.ParticipantBenefitRestriction)
-            Return saved
+            Return DataModule.SaveBenefitFamily()
         End Function
 
         Protected Sub DisplayErrorMessages(ByVal validationResults As ValidationResults)

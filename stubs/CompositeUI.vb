@@ -62,7 +62,6 @@ Namespace Microsoft.Practices.CompositeUI
     ''' instance for each setter marked CreateNew, and registration of event subscriptions.</summary>
     Public Class ManagedObjectCollection
         Private ReadOnly _workItem As WorkItem
-        Private ReadOnly _items As New List(Of Object)
 
         Friend Sub New(ByVal workItem As WorkItem)
             _workItem = workItem
@@ -86,7 +85,6 @@ Namespace Microsoft.Practices.CompositeUI
                 End If
             Next
             _workItem.Subscribe(item)
-            _items.Add(item)
             Return item
         End Function
     End Class
