@@ -59,7 +59,6 @@ Namespace TALMEBEX.LAClinicCountiesController.Interface.BusinessEntities
     End Class
 
     Public Class cClinicList
-        Public Property Name As String
     End Class
 End Namespace
 

@@ -15,11 +15,12 @@ Public Class PrintTests
         Using s As New Screen()
             s.Field(Of CheckBox)("chkReturnLocalAgency").Checked = True
             s.Field(Of CheckBox)("chkNoticeDisqualilfication").Checked = True
+            s.Field(Of CheckBox)("chkNoticeofProgramViolation").Checked = True
             Assert.True(s.Field(Of Label)("lblStartDate").Font.Bold)
             Assert.True(s.Field(Of Button)("btnPrint").Enabled)
             Assert.Empty(s.Click("btnPrint"))
-            Dim report = Reports(s).Single()
-            Assert.Equal("Notice of Disqualification (English)", report(0))
+            Assert.Equal({"Notice of Disqualification (English)", "Notice of Program Violation (English)"}, Reports(s).Select(Function(r) r(0)))
+            Dim report = Reports(s)(0)
             Assert.Contains("@blnReturnChecked = Y", report)
             Assert.Contains("@FFLocalAgencyID = 12", report)
             Assert.Contains("@BFam_ID = b0000000-0000-4000-8000-000000000001", report)

@@ -56,6 +56,16 @@ Public Class ScreenTests
     End Sub
 
     <Fact>
+    Public Sub ValidationMessagesBlockTheSave()
+        Using s As New Screen()
+            Dim saved As String = File.ReadAllText(s.DataFile)
+            s.View.CurrentParticipantSanction.EndDt = New Date(2026, 1, 1)
+            Assert.Equal({"Save Information"}, Screen.Answering(Sub() s.Host.btnSave.PerformClick(), {"OK"}))
+            Assert.Equal(saved, File.ReadAllText(s.DataFile))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub RefreshDropsWhatWasNotSaved()
         Using s As New Screen()
             s.View.CurrentParticipantViolation.Details = "Not saved"
