@@ -385,11 +385,24 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
     End Class
 
+    ''' <summary>Binding of the clinic screens: with no record in its source the control is emptied,
+    ''' so that it does not keep the value of another record.</summary>
     Public Class WicBinding
         Inherits Binding
 
         Public Sub New(ByVal propertyName As String, ByVal dataSource As Object, ByVal dataMember As String, ByVal formattingEnabled As Boolean)
             MyBase.New(propertyName, dataSource, dataMember, formattingEnabled)
+            Dim source = TryCast(dataSource, BindingSource)
+            If source IsNot Nothing Then
+                AddHandler source.CurrentChanged, AddressOf SourceCurrentChanged
+                AddHandler source.ListChanged, AddressOf SourceCurrentChanged
+            End If
+        End Sub
+
+        Private Sub SourceCurrentChanged(ByVal sender As Object, ByVal e As EventArgs)
+            If Me.Control Is Nothing OrElse CType(sender, BindingSource).Count > 0 Then Return
+            Dim target As PropertyDescriptor = TypeDescriptor.GetProperties(Me.Control)(Me.PropertyName)
+            target.SetValue(Me.Control, If(target.PropertyType Is GetType(String), String.Empty, Activator.CreateInstance(target.PropertyType)))
         End Sub
     End Class
 

@@ -40,6 +40,7 @@ Public Class ScreenTests
             Assert.Equal("Lucas Garcia", s.Presenter.CurrentParticipant.FullNameFirstNameFirst)
             Assert.Equal(0, s.Field(Of BindingSource)("bsViolations").Count)
             Assert.Equal("P", s.Field(Of Label)("lblWICStatusData").Text)
+            Assert.Equal("", s.Field(Of TextBox)("txtComments").Text)
             Assert.False(s.Field(Of Button)("btnSanctionsRemoveRow").Enabled)
         End Using
     End Sub
