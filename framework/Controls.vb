@@ -16,8 +16,8 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Property RowEditing As Integer = -1
         Private _source As BindingSource
 
-        ''' <summary>The current row follows the position of the bound source, and a row added at the
-        ''' end becomes the current one.</summary>
+        ''' <summary>The current row follows the position of the bound source, a row added at the end
+        ''' becomes the current one, and the cell in edit shows its row's value again when rows go.</summary>
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             If _source IsNot Nothing Then
                 RemoveHandler _source.PositionChanged, AddressOf SourcePositionChanged
@@ -35,6 +35,8 @@ Namespace TALMEBEX.Infrastructure.Control
             If e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _source.Count - 1 Then
                 _source.Position = e.NewIndex
                 SourcePositionChanged(sender, e)
+            ElseIf e.ListChangedType = ListChangedType.ItemDeleted OrElse e.ListChangedType = ListChangedType.Reset Then
+                Me.RefreshEdit()
             End If
         End Sub
 
@@ -184,6 +186,7 @@ Namespace TALMEBEX.Infrastructure.Control
             picker.CustomFormat = Format
             Dim value As Object = Me.GetValue(rowIndex)
             picker.Value = If(TypeOf value Is Date AndAlso CDate(value) >= picker.MinDate, CDate(value), Date.Today)
+            picker.EditingControlValueChanged = False
         End Sub
 
         Protected Overrides Function GetFormattedValue(ByVal value As Object, ByVal rowIndex As Integer, ByRef cellStyle As DataGridViewCellStyle, ByVal valueTypeConverter As TypeConverter, ByVal formattedValueTypeConverter As TypeConverter, ByVal context As DataGridViewDataErrorContexts) As Object
@@ -207,10 +210,12 @@ Namespace TALMEBEX.Infrastructure.Control
 
         Public Property EditingControlFormattedValue As Object Implements IDataGridViewEditingControl.EditingControlFormattedValue
             Get
+                ' Only a date the user picked replaces the cell's own.
+                If Not EditingControlValueChanged AndAlso EditingControlDataGridView IsNot Nothing Then Return EditingControlDataGridView.CurrentCell.FormattedValue
                 Return Me.Value.ToString(Me.CustomFormat, CultureInfo.InvariantCulture)
             End Get
             Set(ByVal value As Object)
-                Me.Value = Date.ParseExact(CStr(value), Me.CustomFormat, CultureInfo.InvariantCulture)
+                If Not String.IsNullOrEmpty(CStr(value)) Then Me.Value = Date.ParseExact(CStr(value), Me.CustomFormat, CultureInfo.InvariantCulture)
             End Set
         End Property
 

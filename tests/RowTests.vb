@@ -47,6 +47,7 @@ Public Class RowTests
     <Fact>
     Public Sub RemoveViolationAsksAndIsGoneAfterSave()
         Using s As New Screen()
+            s.Field(Of DataGridView)("grdViolations").Focus()
             Dim removed = s.View.CurrentParticipantViolation
             Assert.Equal({"Delete Confirmation"}, s.Click("btnViolationsRemoveRow", "No"))
             Assert.Equal(2, s.Field(Of BindingSource)("bsViolations").Count)
@@ -55,6 +56,7 @@ Public Class RowTests
             Assert.Contains(removed, s.View.CurrentParticipant.cParticipantViolationDeletedList)
             s.Host.btnSave.PerformClick()
             Assert.DoesNotContain(removed.ID.ToString(), File.ReadAllText(s.DataFile))
+            Assert.Equal(New Date(2026, 11, 2), s.View.CurrentParticipant.cParticipantViolationList.Single().ViolationDt)
         End Using
     End Sub
 
