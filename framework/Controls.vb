@@ -16,8 +16,8 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Property RowEditing As Integer = -1
         Private _source As BindingSource
 
-        ''' <summary>The current row follows the position of the bound source, a row added at the end
-        ''' becomes the current one, and the cell in edit shows its row's value again when rows go.</summary>
+        ''' <summary>The current row follows the position of the bound source, and a row added at the
+        ''' end becomes the current one.</summary>
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             If _source IsNot Nothing Then
                 RemoveHandler _source.PositionChanged, AddressOf SourcePositionChanged
@@ -35,8 +35,6 @@ Namespace TALMEBEX.Infrastructure.Control
             If e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _source.Count - 1 Then
                 _source.Position = e.NewIndex
                 SourcePositionChanged(sender, e)
-            ElseIf e.ListChangedType = ListChangedType.ItemDeleted OrElse e.ListChangedType = ListChangedType.Reset Then
-                Me.RefreshEdit()
             End If
         End Sub
 
@@ -118,6 +116,12 @@ Namespace TALMEBEX.Infrastructure.Control
             End If
             MyBase.OnEditingControlShowing(e)
         End Sub
+
+        ''' <summary>No edit starts on a row that is not bound to an item, as while a row is being removed.</summary>
+        Public Overrides Function BeginEdit(ByVal selectAll As Boolean) As Boolean
+            If Me.CurrentCell IsNot Nothing AndAlso Me.CurrentCell.RowIndex < Me.RowCount AndAlso Me.Rows(Me.CurrentCell.RowIndex).DataBoundItem Is Nothing Then Return False
+            Return MyBase.BeginEdit(selectAll)
+        End Function
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
             RowEditing = e.RowIndex
