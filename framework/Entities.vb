@@ -82,34 +82,29 @@ Namespace TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities
             End Get
         End Property
 
-        Private ReadOnly Property StatusCd As String
+        ''' <summary>The current status code (A, P, D…), trimmed.</summary>
+        Public ReadOnly Property WICStatusCd As String
             Get
                 If CurrentApplication Is Nothing OrElse CurrentApplication.CurrentParticipantStatus Is Nothing Then Return String.Empty
                 Return CurrentApplication.CurrentParticipantStatus.WICStatusCd.Trim()
             End Get
         End Property
 
-        Public ReadOnly Property WICStatusCd As String
-            Get
-                Return StatusCd
-            End Get
-        End Property
-
         Public ReadOnly Property IsActiveStatus As Boolean
             Get
-                Return StatusCd = "A"
+                Return WICStatusCd = "A"
             End Get
         End Property
 
         Public ReadOnly Property IsPendingStatus As Boolean
             Get
-                Return StatusCd = "P"
+                Return WICStatusCd = "P"
             End Get
         End Property
 
         Public ReadOnly Property IsDisqualifiedStatus As Boolean
             Get
-                Return StatusCd = "D"
+                Return WICStatusCd = "D"
             End Get
         End Property
 
