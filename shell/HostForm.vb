@@ -6,22 +6,16 @@ Public Class HostForm
     Inherits Form
     Implements IMessageAreaService
 
-    Private ReadOnly _workItem As WorkItem
     Public ReadOnly btnSave As New Button With {.Text = "&Save", .Location = New Point(4, 4)}
     Public ReadOnly btnRefresh As New Button With {.Text = "&Refresh", .Location = New Point(84, 4)}
     Public ReadOnly btnClose As New Button With {.Text = "&Close", .Location = New Point(164, 4)}
     Public ReadOnly lstMessages As New ListBox With {.Dock = DockStyle.Fill, .ForeColor = Color.DarkRed}
     Public ReadOnly lstAlerts As New ListBox With {.Dock = DockStyle.Right, .Width = 300}
     Public Property Screen As Form
-
     Public ReadOnly Property WorkItem As WorkItem
-        Get
-            Return _workItem
-        End Get
-    End Property
 
     Public Sub New(ByVal workItem As WorkItem)
-        _workItem = workItem
+        Me.WorkItem = workItem
         Text = "Clinic Services"
         ClientSize = New Size(960, 720)
         Dim buttons As New Panel With {.Dock = DockStyle.Top, .Height = 30}
@@ -29,8 +23,8 @@ Public Class HostForm
         buttons.Controls.AddRange(New Control() {btnSave, btnRefresh, btnClose})
         messageArea.Controls.AddRange(New Control() {lstMessages, lstAlerts})
         Controls.AddRange(New Control() {buttons, messageArea})
-        AddHandler btnSave.Click, Sub() _workItem.FireTopic(EventTopicNames.Save, Me, EventArgs.Empty)
-        AddHandler btnRefresh.Click, Sub() _workItem.FireTopic(EventTopicNames.RefreshFamily, Me, EventArgs.Empty)
+        AddHandler btnSave.Click, Sub() WorkItem.FireTopic(EventTopicNames.Save, Me, EventArgs.Empty)
+        AddHandler btnRefresh.Click, Sub() WorkItem.FireTopic(EventTopicNames.RefreshFamily, Me, EventArgs.Empty)
         AddHandler btnClose.Click, Sub() Close()
     End Sub
 
@@ -49,7 +43,7 @@ Public Class HostForm
     End Sub
 
     Protected Overrides Sub OnFormClosing(ByVal e As FormClosingEventArgs)
-        _workItem.FireTopic(EventTopicNames.Close, Me, EventArgs.Empty)
+        WorkItem.FireTopic(EventTopicNames.Close, Me, EventArgs.Empty)
         MyBase.OnFormClosing(e)
     End Sub
 
