@@ -275,6 +275,7 @@ Public Class ParticipantViolations
         If Not Me.bsParticipant.Current Is Nothing And _bBindData Then
             DisableSanction()
             SetAccess()
+            PopulateModDateAndUser()
         End If
     End Sub
 

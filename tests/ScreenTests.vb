@@ -42,6 +42,8 @@ Public Class ScreenTests
             Assert.Equal("P", s.Field(Of Label)("lblWICStatusData").Text)
             Assert.Equal("", s.Field(Of TextBox)("txtComments").Text)
             Assert.False(s.Field(Of Button)("btnSanctionsRemoveRow").Enabled)
+            Assert.Equal("", s.Field(Of Label)("lblmodifiedDate").Text)
+            Assert.Equal("", s.Field(Of Label)("lblModifiedUser").Text)
         End Using
     End Sub
 
