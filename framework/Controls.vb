@@ -15,9 +15,10 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Property RowValid As Boolean = True
         Public Property RowEditing As Integer = -1
         Private _source As BindingSource
+        Private _canDelete As Boolean
 
-        ''' <summary>The current row follows the position of the bound source, and a row added at the
-        ''' end becomes the current one.</summary>
+        ''' <summary>The current row follows the position of the bound source, a row added at the
+        ''' end becomes the current one, and Remove Row follows the rows.</summary>
         Protected Overrides Sub OnDataSourceChanged(ByVal e As EventArgs)
             If _source IsNot Nothing Then
                 RemoveHandler _source.PositionChanged, AddressOf SourcePositionChanged
@@ -32,6 +33,7 @@ Namespace TALMEBEX.Infrastructure.Control
         End Sub
 
         Private Sub SourceListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
+            If RemoveRowButton IsNot Nothing Then RemoveRowButton.Enabled = _canDelete AndAlso _source.Count > 0
             If e.ListChangedType = ListChangedType.ItemAdded AndAlso e.NewIndex = _source.Count - 1 Then
                 _source.Position = e.NewIndex
                 SourcePositionChanged(sender, e)
@@ -52,6 +54,7 @@ Namespace TALMEBEX.Infrastructure.Control
 
         Public Sub SetSecurity(ByVal canAdd As Boolean, ByVal canEdit As Boolean, ByVal canDelete As Boolean)
             Me.ReadOnly = Not canEdit
+            _canDelete = canDelete
             If AddRowButton IsNot Nothing Then AddRowButton.Enabled = canAdd
             If RemoveRowButton IsNot Nothing Then RemoveRowButton.Enabled = canDelete AndAlso Me.RowCount > 0
         End Sub

@@ -85,6 +85,7 @@ Public Class RowTests
             Dim images = s.Presenter.CurrentBenefitFamily.cSignatureImageList
             s.Click("btnSanctionsRemoveRow", "Yes")
             Assert.Equal(1, images.Count)
+            Assert.False(s.Field(Of Button)("btnSanctionsRemoveRow").Enabled)
             s.Click("btnSanctionsAddRow")
             s.Field(Of DataGridView)("grdSanctions").EndEdit()
             Dim signature As New cSignatureImage(s.Presenter.BenefitFamilyID)
@@ -93,6 +94,7 @@ Public Class RowTests
             s.Click("btnSanctionsRemoveRow", "Yes")
             Assert.Equal(1, images.Count)
             Assert.Equal(2, s.View.CurrentParticipant.cParticipantSanctionDeletedList.Count)
+            Assert.False(s.Field(Of Button)("btnSanctionsRemoveRow").Enabled)
         End Using
     End Sub
 
