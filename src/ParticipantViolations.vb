@@ -558,7 +558,7 @@ Public Class ParticipantViolations
         End If
 
         ' The editing combo gets only active codes. A cell whose code has Status "D" cannot keep
-        ' it and falls back to the first active entry.
+        ' it and falls back to the first active entry; a cell with no code stays without one.
         If TypeOf (Me.grdViolations.EditingControl) Is ComboBox Then
             Dim combo As ComboBox = CType(Me.grdViolations.EditingControl, ComboBox)
             Dim code As cCode
@@ -566,7 +566,7 @@ Public Class ParticipantViolations
                 Case Me.colViolationType.Index
                     code = CType(combo.SelectedItem, cCode)
                     combo.DataSource = Me._presenter.ViolationTypeActive
-                    If code.Status <> "D" Then
+                    If code Is Nothing OrElse code.Status <> "D" Then
                         combo.SelectedItem = code
                     Else
                         combo.SelectedIndex = 0
@@ -635,7 +635,7 @@ Public Class ParticipantViolations
                 Case Me.colSanctionType.Index
                     code = CType(combo.SelectedItem, cCode)
                     combo.DataSource = Me._presenter.SanctionTypeActive
-                    If code.Status <> "D" Then
+                    If code Is Nothing OrElse code.Status <> "D" Then
                         combo.SelectedItem = code
                     Else
                         combo.SelectedIndex = 0

@@ -946,7 +946,8 @@ Public Class ParticipantViolationsPresenter
     ''' <remarks></remarks>
     Public Function GetLocalAgencyNumber() As Integer
         Dim localAgencyNumber As Integer = 0
-        ' An agency name must be present to look up a number. An empty name returns 0.
+        ' An agency name must be present to look up a number. An empty name, or one that no
+        ' active agency has, returns 0.
         Dim localAgencyName As String = CurrentBenefitFamily.CurrentFamilyClinic.LocalAgencyName
         If Not String.IsNullOrEmpty(localAgencyName) Then
             Dim localAgencies As cLocalAgenciesEntity = GetLocalAgencies()
@@ -956,7 +957,7 @@ Public Class ParticipantViolationsPresenter
             ' Matches on the exact Name of the family clinic's local agency and returns its
             ' FFLocalAgencyID.
             selectedLocalAgency = localAgencies.cLocalAgencyList.FindFirstInTheList(searchItems)
-            localAgencyNumber = selectedLocalAgency.FFLocalAgencyID
+            If selectedLocalAgency IsNot Nothing Then localAgencyNumber = selectedLocalAgency.FFLocalAgencyID
         End If
         Return localAgencyNumber
     End Function

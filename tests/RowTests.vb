@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Text.RegularExpressions
 Imports Xunit
 Imports TALMEBEX.ClinicServicesDataModule.Interface.BusinessEntities
 Imports TALMEBEX.CodeController.Interface.BusinessEntities
@@ -26,6 +27,18 @@ Public Class RowTests
             combo.SelectedIndex = 1
             grid.EndEdit()
             Assert.Equal("SALE", added.ViolationTypeCd)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithNoTypesToOfferANewRowOpensWithoutAType()
+        Using s As New Screen(Function(data) Regex.Replace(data, "<cCode><AssignedCd>(DISQ|WARN|SUSP|DUAL|SALE|MISR)<.*?</cCode>", ""))
+            s.Click("btnViolationsAddRow")
+            Assert.Empty(Editor(s, "grdViolations").Items)
+            Assert.Null(s.View.CurrentParticipantViolation.ViolationTypeCd)
+            s.Click("btnSanctionsAddRow")
+            Assert.Empty(Editor(s, "grdSanctions").Items)
+            Assert.Null(s.View.CurrentParticipantSanction.SanctionTypeCd)
         End Using
     End Sub
 

@@ -20,6 +20,10 @@ Public Class ScreenTests
             Assert.True(s.Field(Of Button)("btnViolationsAddRow").Enabled)
             Assert.False(s.Field(Of DataGridView)("grdViolations").ReadOnly)
         End Using
+        Using s As New Screen(Function(data) data.Replace("<FFLocalAgencyID>12</FFLocalAgencyID><Status>A", "<FFLocalAgencyID>12</FFLocalAgencyID><Status>D"))
+            Assert.Equal(2, s.Field(Of BindingSource)("bsViolations").Count)
+            Assert.Equal(0, s.Presenter.GetLocalAgencyNumber())
+        End Using
     End Sub
 
     <Fact>
