@@ -247,17 +247,17 @@ Public Class ParticipantViolations
         Dim index As Integer = 0
         Dim name As String = String.Empty
         Dim currdate As Date = Nothing
-        Dim date1 As String = String.Empty
+        Dim modifiedDate As String = String.Empty
         For index = 0 To Me.bsViolations.Count - 1
             Dim violation As cParticipantViolation = CType(bsViolations.Item(index), cParticipantViolation)
             If violation.ModifyDt > currdate Then
                 currdate = violation.ModifyDt
                 name = violation.ModifiedUserName
-                date1 = violation.ModifiedDate
+                modifiedDate = violation.ModifiedDate
 
             End If
         Next
-        Me.lblmodifiedDate.Text = date1
+        Me.lblmodifiedDate.Text = modifiedDate
         Me.lblModifiedUser.Text = name
     End Sub
     Public Sub BindParticipantHeaderData() Implements IParticipantViolations.BindParticipantHeaderData
@@ -408,8 +408,7 @@ Public Class ParticipantViolations
 
         Dim langcd As String
 
-        Dim request As New SignatureRequest
-        Dim response As New SignatureResponse
+        Dim response As SignatureResponse
 
         If String.IsNullOrEmpty(Me._presenter.CurrentBenefitFamily.OutputLanguageCd) Then
             langcd = "ENGL"
@@ -440,10 +439,8 @@ Public Class ParticipantViolations
             End If
         Else
 
-            btnSignature.Enabled = False
-
             'If the error message cannot be shown disable the button
-            Dim cParticipant As cParticipant = bsParticipant.Current
+            btnSignature.Enabled = False
         End If
     End Sub
 
@@ -487,8 +484,7 @@ Public Class ParticipantViolations
     ''' name, first name first.
     ''' </summary>
     Private Function FormattedText(ByVal value As String) As String
-        Dim Variable As String = Me.CurrentParticipant.FullNameFirstNameFirst
-        Return String.Format(value, Variable)
+        Return String.Format(value, Me.CurrentParticipant.FullNameFirstNameFirst)
     End Function
 
     Private Sub btnSanctionsDisqualify_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSanctionsDisqualify.Click
@@ -499,12 +495,12 @@ Public Class ParticipantViolations
         If disQualificationConfirmation Then
             If Me.CurrentParticipant IsNot Nothing AndAlso Me.CurrentParticipant.CurrentApplication IsNot Nothing Then
                 If Me.CurrentParticipantSanction IsNot Nothing Then
-                    Dim _NewParticipantStatus As New cParticipantStatus(True, Me.CurrentParticipant.CurrentApplication.ID)
+                    Dim newParticipantStatus As New cParticipantStatus(True, Me.CurrentParticipant.CurrentApplication.ID)
                     ' The code is padded to four characters. DisableSanction trims before
                     ' comparing with "D", so both places must agree.
-                    _NewParticipantStatus.WICStatusCd = "D   "
-                    _NewParticipantStatus.ChangeReasonCd = "DQST"
-                    Me.CurrentParticipant.CurrentApplication.cParticipantStatusList.Add(_NewParticipantStatus)
+                    newParticipantStatus.WICStatusCd = "D   "
+                    newParticipantStatus.ChangeReasonCd = "DQST"
+                    Me.CurrentParticipant.CurrentApplication.cParticipantStatusList.Add(newParticipantStatus)
                     ' The new status makes DisableSanction lock the sanctions grid. Re-reading the
                     ' label binding shows the new status in the header without a rebind.
                     DisableSanction()
@@ -562,7 +558,7 @@ Public Class ParticipantViolations
         If TypeOf (Me.grdViolations.EditingControl) Is ComboBox Then
             Dim combo As ComboBox = CType(Me.grdViolations.EditingControl, ComboBox)
             Dim code As cCode
-            Select Case CType(Me.grdViolations.CurrentCell, DataGridViewCell).ColumnIndex
+            Select Case Me.grdViolations.CurrentCell.ColumnIndex
                 Case Me.colViolationType.Index
                     code = CType(combo.SelectedItem, cCode)
                     combo.DataSource = Me._presenter.ViolationTypeActive
@@ -588,7 +584,7 @@ Public Class ParticipantViolations
                 Me.grdSanctions.RowValid = Me._presenter.ValidateSanctions(Me.CurrentParticipantSanction)
 
 
-                Me.btnSignature.Enabled = If(CurrentParticipantSanction Is Nothing, False, True)
+                Me.btnSignature.Enabled = CurrentParticipantSanction IsNot Nothing
 
                 ' Disqualify needs all sanctions valid, a DISQ sanction starting today, and a
                 ' participant who is active or pending.
@@ -619,7 +615,7 @@ Public Class ParticipantViolations
             ' of the whole list.
             Me.btnSanctionsDisqualify.Enabled = rowValid AndAlso IsValidParticipantSanction() AndAlso ParticipantStatus()
 
-            Me.btnSignature.Enabled = If(CurrentParticipantSanction Is Nothing, False, True)
+            Me.btnSignature.Enabled = CurrentParticipantSanction IsNot Nothing
 
 
             Me.NavigatorControl.EnableNavigation = Me._presenter.ValidViolations And Me._presenter.ValidSanctions
@@ -631,7 +627,7 @@ Public Class ParticipantViolations
         If TypeOf (Me.grdSanctions.EditingControl) Is ComboBox Then
             Dim combo As ComboBox = CType(Me.grdSanctions.EditingControl, ComboBox)
             Dim code As cCode
-            Select Case CType(Me.grdSanctions.CurrentCell, DataGridViewCell).ColumnIndex
+            Select Case Me.grdSanctions.CurrentCell.ColumnIndex
                 Case Me.colSanctionType.Index
                     code = CType(combo.SelectedItem, cCode)
                     combo.DataSource = Me._presenter.SanctionTypeActive
@@ -733,11 +729,9 @@ Public Class ParticipantViolations
             If Not sanction Is Nothing Then
                 ' True only when that sanction starts today and its trimmed type code equals DISQ,
                 ' ignoring case.
-                ValidBoolean = sanction.StartDt.Date.Equals(Date.Now.Date) AndAlso sanction.SanctionTypeCd.Trim.Equals("DISQ".Trim, StringComparison.CurrentCultureIgnoreCase)
+                ValidBoolean = sanction.StartDt.Date.Equals(Date.Now.Date) AndAlso sanction.SanctionTypeCd.Trim.Equals("DISQ", StringComparison.CurrentCultureIgnoreCase)
             End If
         End If
-
-        sanction = Nothing
 
         Return ValidBoolean
     End Function
@@ -805,8 +799,7 @@ Public Class ParticipantViolations
             Dim HashTablevalues As New Hashtable
             HashTablevalues.Add("App_Id", CurrentParticipant.CurrentApplication.ID)
             HashTablevalues.Add("WICStatusCd", "D")
-            Dim currentParticipantStatus As New cParticipantStatus
-            currentParticipantStatus = CurrentParticipant.CurrentApplication.cParticipantStatusList.FindFirstInTheList(HashTablevalues)
+            Dim currentParticipantStatus As cParticipantStatus = CurrentParticipant.CurrentApplication.cParticipantStatusList.FindFirstInTheList(HashTablevalues)
             If Not currentParticipantStatus Is Nothing Then
                 ' Trimming matches the padded "D   " code stored by Disqualify.
                 If currentParticipantStatus.WICStatusCd.Trim().Equals("D") Then
@@ -837,8 +830,7 @@ Public Class ParticipantViolations
             Dim HashTablevalues As New Hashtable
             HashTablevalues.Add("App_Id", CurrentParticipant.CurrentApplication.ID)
             HashTablevalues.Add("WICStatusCd", "D")
-            Dim currentParticipantStatus As New cParticipantStatus
-            currentParticipantStatus = CurrentParticipant.CurrentApplication.cParticipantStatusList.FindFirstInTheList(HashTablevalues)
+            Dim currentParticipantStatus As cParticipantStatus = CurrentParticipant.CurrentApplication.cParticipantStatusList.FindFirstInTheList(HashTablevalues)
             If Not currentParticipantStatus Is Nothing Then
                 If currentParticipantStatus.WICStatusCd.Trim().Equals("D") Then
                     Me.grdSanctions.SetSecurity(False, True, False)
@@ -872,7 +864,7 @@ Public Class ParticipantViolations
         ' A restriction record is added only when there is comment text. Ticking the food box
         ' alone adds none. Family alerts are updated either way.
         If Not String.IsNullOrEmpty(txtComments.Text) Then
-            Dim cParticipantBenefitRestriction As New cParticipantBenefitRestriction(CurrentParticipant.ID, True)
+            Dim benefitRestriction As New cParticipantBenefitRestriction(CurrentParticipant.ID, True)
 
             ' Keeps the comment within the 800-character limit of txtComments. A 900-character
             ' text keeps its first 800.
@@ -881,10 +873,10 @@ Public Class ParticipantViolations
             Else
                 strComment = txtComments.Text
             End If
-            cParticipantBenefitRestriction.NoFoodIn = chkFoodBenefits.Checked
-            cParticipantBenefitRestriction.Comment = strComment
+            benefitRestriction.NoFoodIn = chkFoodBenefits.Checked
+            benefitRestriction.Comment = strComment
 
-            Me.CurrentParticipant.cParticipantBenefitRestrictionList.Add(cParticipantBenefitRestriction)
+            Me.CurrentParticipant.cParticipantBenefitRestrictionList.Add(benefitRestriction)
 
         End If
         Me._presenter.UpdateFamilyAlerts(CSViewModule.Enumerations.FamilyAlertUpdateData.ParticipantBenefitRestriction)
@@ -912,8 +904,7 @@ Public Class ParticipantViolations
         Me.participationViolationPrint.EndDate = Me.dtmEndDate.Value.Date
 
         ' A True result is what enables Print in ValidatePrintData.
-        Dim PrintError As Boolean = Me._presenter.ValidatePrintingOptions(Me.participationViolationPrint)
-        Return PrintError
+        Return Me._presenter.ValidatePrintingOptions(Me.participationViolationPrint)
 
     End Function
 
