@@ -323,7 +323,6 @@ Public Class ParticipantViolationsPresenter
             ' Returns a new list on each read, holding only codes whose Status is "A".
             Dim filteredCodeList As New ClientList(Of cCode)
             Dim SearchItems As New Hashtable
-            SearchItems = New Hashtable
             SearchItems.Add("Status", "A")
             ViolationType.FindIntheList(SearchItems, filteredCodeList)
             Return filteredCodeList
@@ -355,7 +354,6 @@ Public Class ParticipantViolationsPresenter
             ' Returns a new list on each read, holding only codes whose Status is "A".
             Dim filteredCodeList As New ClientList(Of cCode)
             Dim SearchItems As New Hashtable
-            SearchItems = New Hashtable
             SearchItems.Add("Status", "A")
             SanctionType.FindIntheList(SearchItems, filteredCodeList)
             Return filteredCodeList
@@ -369,13 +367,12 @@ Public Class ParticipantViolationsPresenter
     ''' <remarks></remarks>
     Public ReadOnly Property SignatureReasonList() As ClientList(Of cCode)
         Get
-            Dim reasonForNoSignatureList As New ClientList(Of cCode)
+            Dim reasonForNoSignatureList As ClientList(Of cCode)
             Dim activeReasonForNoSignatureList As New ClientList(Of cCode)
             ' Unlike the violation and sanction lists, this list is fetched from the code
             ' service on every read.
             reasonForNoSignatureList = _codeService.GetCodeList(90, False).cCodeList
             Dim SearchItems As New Hashtable
-            SearchItems = New Hashtable
             SearchItems.Add("Status", "A")
             reasonForNoSignatureList.FindIntheList(SearchItems, activeReasonForNoSignatureList)
             Return activeReasonForNoSignatureList
@@ -537,8 +534,6 @@ Public Class ParticipantViolationsPresenter
             _allValidationResults.Add(_sanctionsValidationResults)
         End If
 
-        Dim totalValidationResults As New ClientList(Of ValidationResults)
-
         'Printing Validation
 
         Dim participantViolationResults As ValidationResults = Validation.Validate(Of ParticipantViolationPrint)(View.GetParticipantViolationPrint)
@@ -552,8 +547,7 @@ Public Class ParticipantViolationsPresenter
         ' Passing True makes the lookup throw when the error message service is not
         ' registered.
         Dim errorMessageService As IErrorMessageService = WorkItem.Services.Get(Of IErrorMessageService)(True)
-        Dim BOUIMsgs As New ClientList(Of cErrorMessage)
-        BOUIMsgs.Clear()
+        Dim errorMessages As New ClientList(Of cErrorMessage)
 
         For Each validationResults As ValidationResults In _allValidationResults
             ' Each entry must be a WICValidationResult, because the typed loop variable casts
@@ -564,7 +558,7 @@ Public Class ParticipantViolationsPresenter
                 ' Parameters with String.Format.
                 ErrorMessageDisplayText = errorMessageService.GetErrorMessage(Convert.ToInt32(validationResult.Message))
                 ErrorMessageDisplayText.PublicErrorDc = String.Format(ErrorMessageDisplayText.PublicErrorDc, validationResult.Parameters)
-                BOUIMsgs.Add(ErrorMessageDisplayText)
+                errorMessages.Add(ErrorMessageDisplayText)
                 _strErrormsg.AppendLine(ErrorMessageDisplayText.PublicErrorDc)
             Next
         Next
@@ -575,7 +569,7 @@ Public Class ParticipantViolationsPresenter
         ' Success depends only on the messages built above, so stored violation or sanction
         ' results that are valid add nothing. Save reads _strErrormsg from this run, so any
         ' message here blocks the next Save.
-        Return (BOUIMsgs.Count = 0)
+        Return (errorMessages.Count = 0)
 
     End Function
 
@@ -695,7 +689,7 @@ Public Class ParticipantViolationsPresenter
         ' Binding happens after base readiness so the view reads the current family and
         ' participant.
         View.BindData()
-        Dim localAgencyNumber As Integer = GetLocalAgencyNumber()
+        GetLocalAgencyNumber()
     End Sub
 
     ''' <summary>
@@ -760,7 +754,7 @@ Public Class ParticipantViolationsPresenter
     Public ReadOnly Property ReasonList() As ClientList(Of String)
         Get
             Dim reasons As New ClientList(Of String)
-            Dim infoClientReasonCodeList As New ClientList(Of cCode)
+            Dim infoClientReasonCodeList As ClientList(Of cCode)
             infoClientReasonCodeList = CodeType.cCodeList
 
             For Each infoClientReason As cCode In infoClientReasonCodeList
@@ -817,11 +811,7 @@ Public Class ParticipantViolationsPresenter
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetSignaturePadEntity(ByVal typeCode As String, ByVal languageCode As String) As TALMEBEX.Services.SystemAdministration.BusinessObjects.SignaturePadDatasetEntity
-        Dim entity As New TALMEBEX.Services.SystemAdministration.BusinessObjects.SignaturePadDatasetEntity
-        ' The returned entity is the one from the service call, not the instance created
-        ' above.
-        entity = _systemAdminClinicService.GetSignaturePadTextByCode(typeCode, languageCode)
-        Return entity
+        Return _systemAdminClinicService.GetSignaturePadTextByCode(typeCode, languageCode)
     End Function
 
     ''' <summary>
@@ -831,11 +821,7 @@ Public Class ParticipantViolationsPresenter
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GetSignatureFromPad(ByVal request As TALMEBEX.SignatureCaptureController.Interface.BusinessEntities.SignatureRequest) As TALMEBEX.SignatureCaptureController.Interface.BusinessEntities.SignatureResponse
-        Dim response As New TALMEBEX.SignatureCaptureController.Interface.BusinessEntities.SignatureResponse
-        ' The returned response is the one from the signature service, not the instance
-        ' created above.
-        response = _signatureService.GetSignature(request)
-        Return response
+        Return _signatureService.GetSignature(request)
     End Function
 
     ''' <summary>
@@ -896,7 +882,7 @@ Public Class ParticipantViolationsPresenter
         Dim result As String = String.Empty
         ' An empty or Nothing description returns String.Empty without fetching codes.
         If Not String.IsNullOrEmpty(longDescription) Then
-            Dim infoClientList As New ClientList(Of cCode)
+            Dim infoClientList As ClientList(Of cCode)
             Dim infoClient As New cCode
             infoClientList = _codeService.GetCodeList(90, False).cCodeList
             Dim searchItems As New Hashtable
@@ -978,14 +964,14 @@ Public Class ParticipantViolationsPresenter
     End Sub
 
     Public Function GetLanguageCode() As Integer
-        Dim outputLanguageCode As Integer = 4
+        Dim outputLanguageCode As Integer = ClinicServicesDataModule.Enumerations.WICLanguageCd.English
         If Not CurrentBenefitFamily Is Nothing Then
-            ' An empty code or "ENGL" gives 4 and "SPAN" gives 5. Any other code, or no
-            ' family, keeps 4.
+            ' An empty code or "ENGL" gives English and "SPAN" gives Spanish. Any other code,
+            ' or no family, keeps English.
             If String.IsNullOrEmpty(CurrentBenefitFamily.OutputLanguageCd) OrElse CurrentBenefitFamily.OutputLanguageCd.Trim().ToUpper() = "ENGL" Then
-                outputLanguageCode = 4
+                outputLanguageCode = ClinicServicesDataModule.Enumerations.WICLanguageCd.English
             ElseIf CurrentBenefitFamily.OutputLanguageCd.Trim().ToUpper() = "SPAN" Then
-                outputLanguageCode = 5
+                outputLanguageCode = ClinicServicesDataModule.Enumerations.WICLanguageCd.Spanish
             End If
         End If
         Return outputLanguageCode
@@ -994,7 +980,7 @@ Public Class ParticipantViolationsPresenter
     Public Sub GenerateReport(ByVal UIOutputKey As Byte, ByVal Parameters As Dictionary(Of Object, Object), ByVal displaytext As String)
         Dim UIOutputService As IUIOutputService = WorkItem.Services.Get(Of IUIOutputService)(True)
 
-        Dim ProceedToGenerateWICID As Boolean = True
+        Dim proceedToPrint As Boolean = True
 
         Try
             'Check the Do not mail in warning
@@ -1008,12 +994,12 @@ Public Class ParticipantViolationsPresenter
                     ' Answering No skips printing entirely. Yes or closing by other means
                     ' prints as usual.
                     If result = Windows.Forms.DialogResult.No Then
-                        ProceedToGenerateWICID = False
+                        proceedToPrint = False
                     End If
                 End If
             End If
 
-            If ProceedToGenerateWICID Then
+            If proceedToPrint Then
                 ' Exceptions from the message lookup, the dialog or the printing go to the
                 ' caller unchanged.
                 UIOutputService.PrintUIOutput(UIOutputKey, Parameters)
