@@ -291,7 +291,7 @@ Namespace TALMEBEX.SignatureCaptureController
             response.SPP_ID = prompt.ID
             response.SignaturePadText = String.Format(prompt.PromptText, request.Variable)
             Dim reasons = _codes.GetCodeList(90, False).cCodeList.ToDictionary(Function(c) c.AssignedCd, Function(c) c.LongDc)
-            Dim result = SignaturePadDevice.SignaturePad.Capture(response.SignaturePadText, request.PersonType, reasons)
+            Dim result = SignaturePadDevice.SignaturePad.CaptureSignature(response.SignaturePadText, request.PersonType, reasons)
             If result Is Nothing Then
                 response.ErrorMessage = "The signature was cancelled"
             Else

@@ -22,7 +22,7 @@ Namespace SignaturePadDevice
         Private ReadOnly picSignature As New PictureBox With {.Location = New Point(10, 100), .Size = New Size(380, 120), .BorderStyle = BorderStyle.FixedSingle}
 
         ''' <summary>Shows the pad; Nothing when the signer cancels.</summary>
-        Public Shared Function Capture(ByVal padText As String, ByVal personTypes As IEnumerable(Of String), ByVal reasons As IDictionary(Of String, String)) As SignaturePadResult
+        Public Shared Function CaptureSignature(ByVal padText As String, ByVal personTypes As IEnumerable(Of String), ByVal reasons As IDictionary(Of String, String)) As SignaturePadResult
             Using pad As New SignaturePad(padText, personTypes, reasons)
                 If pad.ShowDialog() <> DialogResult.OK Then Return Nothing
                 Return pad.Result()
